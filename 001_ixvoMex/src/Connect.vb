@@ -928,6 +928,8 @@ Public Class Connect
                         objExcel = DirectCast(Marshal.GetActiveObject("Excel.Application"), Excel.Application)
                     Catch
                         MessageBox.Show("torreVel can't detect open " + officeApplication + " " + applicationSpecific + Chr(13) + "If the " + applicationSpecific + " is open, please restart your PC.", appTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        searchTerm = "#123#"
+                        Return searchTerm
                     End Try
 
                     ' Only a single-cell selection is searched. A range of two or more cells
