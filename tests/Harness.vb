@@ -105,8 +105,8 @@ Public MustInherit Class AddInTest
         Return New Object() {home, wiki, fromLang, toLang, remember, notify, dontShowAM, uses}
     End Function
 
-    ' Stands in for the update server, reached through the proxy setting, publishing version.
-    ' Nothing gives a server that can't be reached.
+    ' Stands in for the update server, reached through the proxy setting, publishing version to
+    ' every request. Nothing gives a server that can't be reached.
     Protected Sub Publish(ByVal version As String)
         server = New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
         server.Start()
@@ -118,14 +118,16 @@ Public MustInherit Class AddInTest
         Dim listener As Net.Sockets.TcpListener = server
         Dim serve As New Threading.Thread(Sub()
                                               Try
-                                                  Using client As Net.Sockets.TcpClient = listener.AcceptTcpClient()
-                                                      Dim reader As New IO.StreamReader(client.GetStream())
-                                                      requested = reader.ReadLine()
-                                                      Do While reader.ReadLine() <> ""
-                                                      Loop
-                                                      Dim reply() As Byte = Text.Encoding.ASCII.GetBytes("HTTP/1.0 200 OK" & vbCrLf & "Content-Length: " & version.Length & vbCrLf & vbCrLf & version)
-                                                      client.GetStream().Write(reply, 0, reply.Length)
-                                                  End Using
+                                                  Do
+                                                      Using client As Net.Sockets.TcpClient = listener.AcceptTcpClient()
+                                                          Dim reader As New IO.StreamReader(client.GetStream())
+                                                          requested = reader.ReadLine()
+                                                          Do While reader.ReadLine() <> ""
+                                                          Loop
+                                                          Dim reply() As Byte = Text.Encoding.ASCII.GetBytes("HTTP/1.0 200 OK" & vbCrLf & "Content-Length: " & version.Length & vbCrLf & vbCrLf & version)
+                                                          client.GetStream().Write(reply, 0, reply.Length)
+                                                      End Using
+                                                  Loop
                                               Catch ex As Net.Sockets.SocketException
                                               End Try
                                           End Sub)

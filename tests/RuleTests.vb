@@ -193,6 +193,16 @@ Public Class RuleTests
     End Sub
 
     <Fact>
+    Public Sub EachCheckOnRequestInOneRunReachesTheServer()
+        Publish("0.1")
+        For check As Integer = 1 To 3
+            requested = Nothing
+            Assert.Equal({"You have an up-to-date version"}, Messages(Sub() checkNewVer(notifyAboutNewVer, numOfUses, True)))
+            Assert.StartsWith("GET http://www.addin-updates.example/version.txt ", requested)
+        Next
+    End Sub
+
+    <Fact>
     Public Sub TheSettingsFormRevertsUnknownEntriesAndFollowsRememberLastChoice()
         addIn.settingsPressed(Control("settingsButton"))
         Dim form As frmSettings = OpenForm(Of frmSettings)()

@@ -594,6 +594,7 @@ Module simuFunctions
           Dim Reader As New System.IO.StreamReader(MyWebClient.OpenRead("http://www.addin-updates.example/version.txt"))
 
           newVer = Reader.ReadToEnd()
+          Reader.Close()
           ' The reply must be "major.minor" with numeric parts, for example "2.3". Anything else
           ' throws into the inner Catch.
           VersionConverter = Split(newVer, ".")
