@@ -41,6 +41,13 @@ Public Class JobTests
         Expect("http://www.fr.wikipedia.org/wiki/Tour%20Eiffel")
         Assert.Empty(Messages(Sub() addIn.wikiSearchPressed(Control("wikiSearchButton4"))))
         Assert.Equal({"http://www.fr.wikipedia.org/wiki/Tour%20Eiffel"}, Handed())
+        ' With no browser the error report can't open either, and the press ends in an error.
+        ' The next press still searches.
+        word.Selection.Text = "Louvre"
+        Assert.Throws(Of ComponentModel.Win32Exception)(Sub() addIn.wikiSearchPressed(Control("wikiSearchButton4")))
+        word.Selection.Text = "Tour Eiffel"
+        Assert.Empty(Messages(Sub() addIn.wikiSearchPressed(Control("wikiSearchButton4"))))
+        Assert.Equal("http://www.fr.wikipedia.org/wiki/Tour%20Eiffel", Handed().Last())
     End Sub
 
     <Fact>
@@ -70,9 +77,18 @@ Public Class JobTests
     Public Sub GoogleTranslateHandsOverTheLanguageCodesAndTheText()
         addIn.comboChanged(Control("toCombo"), "French")
         word.Selection.Text = "good morning"
-        Expect("http://translate.google.com/#auto|fr|good%20morning")
+        Expect("http://translate.google.com/#auto|fr|good%20morning", "http://translate.google.com/#auto|ms|good%20morning")
         Assert.Empty(Messages(Sub() addIn.googleTranslatePressed(Control("googleTranslateButton"))))
-        Assert.Equal({"http://translate.google.com/#auto|fr|good%20morning"}, Handed())
+        addIn.comboChanged(Control("toCombo"), "Malay")
+        Assert.Empty(Messages(Sub() addIn.googleTranslatePressed(Control("googleTranslateButton"))))
+        Assert.Equal({"http://translate.google.com/#auto|fr|good%20morning", "http://translate.google.com/#auto|ms|good%20morning"}, Handed())
+        ' With no document open the press ends in an error, and the next press still translates.
+        Dim selection As Word.Selection = word.Selection
+        word.Selection = Nothing
+        Assert.Throws(Of ComponentModel.Win32Exception)(Sub() addIn.googleTranslatePressed(Control("googleTranslateButton")))
+        word.Selection = selection
+        Assert.Empty(Messages(Sub() addIn.googleTranslatePressed(Control("googleTranslateButton"))))
+        Assert.Equal("http://translate.google.com/#auto|ms|good%20morning", Handed().Last())
     End Sub
 
     <Fact>

@@ -215,8 +215,10 @@ Public Class RuleTests
         Assert.True(form.cmbFrom.Enabled And form.cmbTo.Enabled)
         Assert.False(rememberLastCoice)
         form.cmbFrom.Text = "Swahili"
-        Assert.Equal("Translation form Swahili to English is not supported by Microsoft Translator service.", form.lblBabelSupport.Text)
+        Assert.Equal("Translation from Swahili to English is not supported by Microsoft Translator service.", form.lblBabelSupport.Text)
         Assert.True(form.imgHelp.Visible)
+        form.cmbTo.Text = "Maltese"
+        Assert.Equal("Translation from Swahili to Maltese is not supported by Microsoft Translator service.", form.lblBabelSupport.Text)
     End Sub
 
     <Fact>

@@ -393,6 +393,7 @@ Public Class Connect
             End If
         Catch ex As Exception
             ' Something went wrong, treat it
+            busy = False
             treatError(errorNum, ex, userMessage, errorSeverity)
         End Try
     End Sub
@@ -421,6 +422,7 @@ Public Class Connect
             End If
         Catch ex As Exception
             ' Something went wrong, treat it
+            busy = False
             treatError(errorNum, ex, userMessage, errorSeverity)
         End Try
     End Sub
@@ -448,6 +450,7 @@ Public Class Connect
             End If
         Catch ex As Exception
             ' Something went wrong, treat it
+            busy = False
             treatError(errorNum, ex, userMessage, errorSeverity)
         End Try
     End Sub
@@ -488,6 +491,7 @@ Public Class Connect
             End If
         Catch ex As Exception
             ' Something went wrong, treat it
+            busy = False
             treatError(errorNum, ex, userMessage, errorSeverity)
         End Try
     End Sub
@@ -521,6 +525,7 @@ Public Class Connect
             End If
         Catch ex As Exception
             ' Something went wrong, treat it
+            busy = False
             treatError(errorNum, ex, userMessage, errorSeverity)
         End Try
     End Sub
@@ -558,6 +563,7 @@ Public Class Connect
             End If
         Catch ex As Exception
             ' Something went wrong, treat it
+            busy = False
             treatError(errorNum, ex, userMessage, errorSeverity)
         End Try
     End Sub
@@ -595,6 +601,7 @@ Public Class Connect
             End If
         Catch ex As Exception
             ' Something went wrong, treat it
+            busy = False
             treatError(errorNum, ex, userMessage, errorSeverity)
         End Try
     End Sub
@@ -632,6 +639,7 @@ Public Class Connect
             End If
         Catch ex As Exception
             ' Something went wrong, treat it
+            busy = False
             treatError(errorNum, ex, userMessage, errorSeverity)
         End Try
     End Sub
@@ -1197,7 +1205,7 @@ Public Class Connect
                     errorNum = 119
                     Return PictureConverter.ImageToPictureDisp(My.Resources.simuIcon32)
                 Case "googleTranslate32"
-                    errorNum = 1201
+                    errorNum = 120
                     Return PictureConverter.ImageToPictureDisp(My.Resources.googleTranslate32)
                 Case "acronymSearch32"
                     errorNum = 121

@@ -595,6 +595,7 @@ Module simuFunctions
 
           newVer = Reader.ReadToEnd()
           Reader.Close()
+          MyWebClient.Dispose()
           ' The reply must be "major.minor" with numeric parts, for example "2.3". Anything else
           ' throws into the inner Catch.
           VersionConverter = Split(newVer, ".")

@@ -201,7 +201,7 @@ Module simuVariables
         {"lv", "Latvian"}, _
         {"lt", "Lithuanian"}, _
         {"mk", "Macedonian"}, _
-        {"ml", "Malay"}, _
+        {"ms", "Malay"}, _
         {"mt", "Maltese"}, _
         {"no", "Norwegian"}, _
         {"fa", "Persian"}, _

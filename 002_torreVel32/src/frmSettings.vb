@@ -186,7 +186,7 @@ Public Class frmSettings
                 microsoftTranslateValidityCheck(preferedFromLang, preferedToLang)
                 errorNum = 517
                 If Not microsofTranslateValidity Then
-                    lblBabelSupport.Text = "Translation form " & preferedFromLang & " to " & preferedToLang & " is not supported by Microsoft Translator service."
+                    lblBabelSupport.Text = "Translation from " & preferedFromLang & " to " & preferedToLang & " is not supported by Microsoft Translator service."
                     imgHelp.Visible = True
                 Else
                     lblBabelSupport.Text = ""
@@ -221,6 +221,16 @@ Public Class frmSettings
                 settingsChanged = True
                 btnApply.Enabled = True
                 errorNum = 520
+                ' The same check as for the "From" language, with the new "To" language.
+                microsoftTranslateValidityCheck(preferedFromLang, preferedToLang)
+                errorNum = 521
+                If Not microsofTranslateValidity Then
+                    lblBabelSupport.Text = "Translation from " & preferedFromLang & " to " & preferedToLang & " is not supported by Microsoft Translator service."
+                    imgHelp.Visible = True
+                Else
+                    lblBabelSupport.Text = ""
+                    imgHelp.Visible = False
+                End If
             End If
 
 
