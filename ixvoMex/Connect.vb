@@ -992,7 +992,7 @@ Public Class Connect
                     errorSeverity = 1
                     ' Only a text selection inside a shape is accepted. Selected slides or
                     ' whole shapes are refused.
-                    If objPowerPoint.ActiveWindow.Selection.Type = PowerPoint.PpSelectionType.ppSelectText Then
+                    If objPowerPoint.ActiveWindow.Selection.Type = PowerPoint.PpSelectionType.ppSelectionText Then
                         ' We have selected a range
                         errorNum = 91
                         userMessage = ""

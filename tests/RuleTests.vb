@@ -50,7 +50,7 @@ Public Class RuleTests
         Marshal.RegisterActiveObject("PowerPoint.Application", powerPointApp)
         ConnectTo(powerPointApp)
         Assert.Equal({"Please select text"}, Search())
-        powerPointApp.ActiveWindow.Selection.Type = PowerPoint.PpSelectionType.ppSelectText
+        powerPointApp.ActiveWindow.Selection.Type = PowerPoint.PpSelectionType.ppSelectionText
         powerPointApp.ActiveWindow.Selection.TextRange.Text = " "
         Assert.Equal({"Please select text in the Presentation"}, Search())
         Assert.Empty(Handed())

@@ -4,7 +4,7 @@ Namespace Microsoft.Office.Interop.PowerPoint
 
     Public Enum PpSelectionType
         ppSelectionNone = 0
-        ppSelectText = 3
+        ppSelectionText = 3
     End Enum
 
     Public Class Application

@@ -140,7 +140,7 @@ Public Class frmHost
                 officeApp.ActiveWindow.RangeSelection.Count = Split(selected.Replace(vbCrLf, vbLf), vbLf).Length
                 officeApp.ActiveWindow.RangeSelection.Text = lines(firstLine)
             Case "PowerPoint"
-                officeApp.ActiveWindow.Selection.Type = If(selected = "", PowerPoint.PpSelectionType.ppSelectionNone, PowerPoint.PpSelectionType.ppSelectText)
+                officeApp.ActiveWindow.Selection.Type = If(selected = "", PowerPoint.PpSelectionType.ppSelectionNone, PowerPoint.PpSelectionType.ppSelectionText)
                 officeApp.ActiveWindow.Selection.TextRange.Text = selected
             Case "Outlook"
                 officeApp.Inspector.HTMLEditor.Selection.Text = selected
