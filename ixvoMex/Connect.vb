@@ -66,7 +66,7 @@ Public Class Connect
             ' applicationObject, officeApplication, applicationSpecific and selectionType are
             ' not set here, and GetCustomUI then falls to its Case Else.
             If TypeOf application Is Word.Application Then
-                applicationObject = DirectCast(application, Word.Application)
+                applicationObject = application
                 officeApplication = "Word"
                 applicationSpecific = "Document"
                 ' selectionType carries its own leading and trailing spaces because it is
@@ -74,17 +74,17 @@ Public Class Connect
                 ' example, Excel gives "Please select cell in the Book".
                 selectionType = " text "
             ElseIf TypeOf application Is Excel.Application Then
-                applicationObject = DirectCast(application, Excel.Application)
+                applicationObject = application
                 officeApplication = "Excel"
                 applicationSpecific = "Book"
                 selectionType = " cell "
             ElseIf TypeOf application Is PowerPoint.Application Then
-                applicationObject = DirectCast(application, PowerPoint.Application)
+                applicationObject = application
                 officeApplication = "PowerPoint"
                 applicationSpecific = "Presentation"
                 selectionType = " text "
             ElseIf TypeOf application Is Outlook.Application Then
-                applicationObject = DirectCast(application, Outlook.Application)
+                applicationObject = application
                 officeApplication = "Outlook"
                 applicationSpecific = "Message"
                 selectionType = " text "
@@ -1307,11 +1307,11 @@ Public Class Connect
                 errorNum = 129
                 userMessage = ""
                 errorSeverity = 1
-                Return CType(GetPictureFromIPicture(picture), System.Drawing.Image)
+                Return GetPictureFromIPicture(picture)
             Catch ex As Exception
                 ' Something went wrong, treat it
                 treatError(errorNum, ex, userMessage, errorSeverity)
-                Return CType(GetPictureFromIPicture(picture), System.Drawing.Image)
+                Return GetPictureFromIPicture(picture)
             End Try
         End Function
     End Class

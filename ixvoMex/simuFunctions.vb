@@ -208,7 +208,7 @@ Module simuFunctions
           fileWriter.Write(savedSettings)
           fileWriter.Close()
         Catch ex As Exception
-          MsgBox(ex.Message.ToString(), MsgBoxStyle.Exclamation, appTitle)
+          MsgBox(ex.Message, MsgBoxStyle.Exclamation, appTitle)
         End Try
       Else
         Try
@@ -216,7 +216,7 @@ Module simuFunctions
           fileCreator.Write(savedSettings)
           fileCreator.Close()
         Catch ex As Exception
-          MsgBox(ex.Message.ToString(), MsgBoxStyle.Exclamation, appTitle)
+          MsgBox(ex.Message, MsgBoxStyle.Exclamation, appTitle)
         End Try
       End If
     Catch ex As Exception
@@ -295,7 +295,7 @@ Module simuFunctions
       searchTerm = Nothing
     Catch ex As Exception
       searchTerm = Nothing
-      MsgBox(ex.Message.ToString(), MsgBoxStyle.Exclamation, appTitle)
+      MsgBox(ex.Message, MsgBoxStyle.Exclamation, appTitle)
     End Try
   End Sub
 
@@ -311,7 +311,7 @@ Module simuFunctions
       searchTerm = Nothing
     Catch ex As Exception
       searchTerm = Nothing
-      MsgBox(ex.Message.ToString(), MsgBoxStyle.Exclamation, appTitle)
+      MsgBox(ex.Message, MsgBoxStyle.Exclamation, appTitle)
     End Try
   End Sub
 
@@ -397,7 +397,7 @@ Module simuFunctions
         searchTerm = Nothing
       Catch ex As Exception
         searchTerm = Nothing
-        MsgBox(ex.Message.ToString(), MsgBoxStyle.Exclamation, appTitle)
+        MsgBox(ex.Message, MsgBoxStyle.Exclamation, appTitle)
       End Try
     Catch ex As Exception
       treatError(errorNum, ex, userMessage, errorSeverity)
@@ -543,7 +543,7 @@ Module simuFunctions
         searchTerm = Nothing
       Catch ex As Exception
         searchTerm = Nothing
-        MsgBox(ex.Message.ToString(), MsgBoxStyle.Exclamation, appTitle)
+        MsgBox(ex.Message, MsgBoxStyle.Exclamation, appTitle)
       End Try
     Catch ex As Exception
       treatError(errorNum, ex, userMessage, errorSeverity)
@@ -717,7 +717,7 @@ Module simuFunctions
       builtErrorMsg = "-"
       errorTitle = builtErrorMsg
     Else
-      builtErrorMsg = errorMsg.Message.ToString()
+      builtErrorMsg = errorMsg.Message
       errorTitle = builtErrorMsg
       builtErrorMsg = urlTreat(builtErrorMsg)
     End If
