@@ -984,8 +984,6 @@ Public Class Connect
                     errorNum = 89
                     userMessage = ""
                     errorSeverity = 1
-                    Dim activeWindowSelection As PowerPoint.Selection
-                    activeWindowSelection = objPowerPoint.ActiveWindow.Selection
 
                     errorNum = 90
                     userMessage = ""
@@ -1008,7 +1006,6 @@ Public Class Connect
                         searchTerm = "#123#"
                         Return searchTerm
                     End If
-                    activeWindowSelection = Nothing
 
                     ' Check if the selection is not empty
                     errorNum = 93

@@ -779,22 +779,14 @@ Module simuFunctions
     Try
       Dim searchTermLen As Integer
       Dim iStringLen, iSpecialCharsArray As Integer
-      Dim stringPieceCount As Integer
       Dim stringPiece As String
       Dim hexCode As String
-      Dim stringPieceArray() As String
 
 
       '
       'Locate the length of the initial string
       '
       searchTermLen = Len(searchTerm)
-
-      '
-      'ReDim the array to accommodate the escape characters
-      '
-      ReDim stringPieceArray(searchTermLen)
-      stringPieceCount = searchTermLen
 
       '
       'Locate and replace all forbidden characters (that may come in - others will also come through and will not be replace by the below logic, but there is code to make sure that there is no crash
