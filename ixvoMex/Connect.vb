@@ -1055,7 +1055,7 @@ Public Class Connect
                             Try
                                 ' The text comes from the HTML editor's current selection
                                 ' range.
-                                searchTerm = objInspector.HTMLEditor.Selection.CreateRange().Text.ToString()  ' (2 read mail - working) (2 Error handling done) (2 Translation OK)
+                                searchTerm = objInspector.HTMLEditor.Selection.CreateRange().Text.ToString()
 
                             Catch e As Exception
                                 MsgBox("Can't extract selected HTML text")
@@ -1075,7 +1075,7 @@ Public Class Connect
                             If officeVersion = "2007" Or officeVersion = "2010" Then
                                 ' Works fine on 2007, but not on 2010 as the version object isn't supported
 
-                                searchTerm = objMailItem.GetInspector.WordEditor.Application.Selection.Text  ' (4 read mail - working) (2 Error handling done) (2 Translation OK)
+                                searchTerm = objMailItem.GetInspector.WordEditor.Application.Selection.Text
                                 errorNum = 102
                                 userMessage = "Failed to extract selected text"
                             Else
