@@ -705,7 +705,7 @@ Module simuFunctions
   'Treat errors
   '
   '
-  Public Sub treatError(ByRef errorNum As Int16, ByRef errorMsg As Exception, ByRef userMessage As String, ByRef errorSeverity As Int16)
+  Public Sub treatError(ByRef errorNum As Int16, ByRef errorException As Exception, ByRef userMessage As String, ByRef errorSeverity As Int16)
     Dim builtErrorMsg, builtErrorMsg1, errorNumConverted, usageStats, severityReport, errorTitle As String
     Dim numOfLetters As Integer
 
@@ -713,11 +713,11 @@ Module simuFunctions
     searchTerm = Nothing
 
     'Verify to see if we have an actual exception to report
-    If errorMsg Is Nothing Then
+    If errorException Is Nothing Then
       builtErrorMsg = "-"
       errorTitle = builtErrorMsg
     Else
-      builtErrorMsg = errorMsg.Message
+      builtErrorMsg = errorException.Message
       errorTitle = builtErrorMsg
       builtErrorMsg = urlTreat(builtErrorMsg)
     End If

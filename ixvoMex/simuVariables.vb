@@ -94,7 +94,7 @@ Module simuVariables
     ''' This holds the Exception object itself, not text; userMessage carries the wording shown to
     ''' the user.
     ''' </summary>
-    Public errorMsg As Exception
+    Public errorException As Exception
     Public userMessage As String
     'Holds the severity of the error.
     'There are 4 severity classes:
