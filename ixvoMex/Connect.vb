@@ -135,8 +135,8 @@ Public Class Connect
             ' run.
             If officeVersion = "2007" Or officeVersion = "2010" Or officeVersion = "00" Then
             Else
-                ' Chr(13) puts the second sentence on its own line in the message box.
-                MessageBox.Show("This add-in supports Office 2007 and Office 2010." + Chr(13) + "Please uninstall it and install again.", appTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                ' vbCr puts the second sentence on its own line in the message box.
+                MessageBox.Show("This add-in supports Office 2007 and Office 2010." + vbCr + "Please uninstall it and install again.", appTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
             End If
 
@@ -907,7 +907,7 @@ Public Class Connect
                         objWord = DirectCast(Marshal.GetActiveObject("Word.Application"), Word.Application)
                     Catch
 
-                        MessageBox.Show("torreVel can't detect open " + officeApplication + " " + applicationSpecific + Chr(13) + "If the " + applicationSpecific + " is open, please restart your PC.", appTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        MessageBox.Show("torreVel can't detect open " + officeApplication + " " + applicationSpecific + vbCr + "If the " + applicationSpecific + " is open, please restart your PC.", appTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
                         searchTerm = "#123#"
                         Return searchTerm
                     End Try
@@ -921,7 +921,7 @@ Public Class Connect
                     ' An empty string, a single space and bare line breaks all count as no
                     ' selection. Any other text, even a single character, passes through
                     ' untrimmed.
-                    If searchTerm = "" Or searchTerm = " " Or searchTerm = Chr(13) Or searchTerm = Chr(13) & Chr(10) Or searchTerm = Chr(10) Then
+                    If searchTerm = "" Or searchTerm = " " Or searchTerm = vbCr Or searchTerm = vbCrLf Or searchTerm = vbLf Then
                         MessageBox.Show("Please select" + selectionType + "in the " + applicationSpecific, "Info", MessageBoxButtons.OK, MessageBoxIcon.Information)
                         searchTerm = "#123#"
                         Return searchTerm
@@ -935,7 +935,7 @@ Public Class Connect
                     Try
                         objExcel = DirectCast(Marshal.GetActiveObject("Excel.Application"), Excel.Application)
                     Catch
-                        MessageBox.Show("torreVel can't detect open " + officeApplication + " " + applicationSpecific + Chr(13) + "If the " + applicationSpecific + " is open, please restart your PC.", appTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        MessageBox.Show("torreVel can't detect open " + officeApplication + " " + applicationSpecific + vbCr + "If the " + applicationSpecific + " is open, please restart your PC.", appTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
                         searchTerm = "#123#"
                         Return searchTerm
                     End Try
@@ -951,7 +951,7 @@ Public Class Connect
                         ' underlying value.
                         searchTerm = objExcel.ActiveWindow.RangeSelection.Text.ToString()
                         ' Check if the selection is not empty
-                        If searchTerm = "" Or searchTerm = " " Or searchTerm = Chr(13) Or searchTerm = Chr(13) & Chr(10) Or searchTerm = Chr(10) Then
+                        If searchTerm = "" Or searchTerm = " " Or searchTerm = vbCr Or searchTerm = vbCrLf Or searchTerm = vbLf Then
                             errorNum = 86
                             userMessage = ""
                             errorSeverity = 1
@@ -975,7 +975,7 @@ Public Class Connect
                     Try
                         objPowerPoint = DirectCast(Marshal.GetActiveObject("PowerPoint.Application"), PowerPoint.Application)
                     Catch
-                        MessageBox.Show("torreVel can't detect open " + officeApplication + " " + applicationSpecific + Chr(13) + "If the " + applicationSpecific + " is open, please restart your PC.", appTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        MessageBox.Show("torreVel can't detect open " + officeApplication + " " + applicationSpecific + vbCr + "If the " + applicationSpecific + " is open, please restart your PC.", appTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
                         searchTerm = "#123#"
                         Return searchTerm
                     End Try
@@ -1011,7 +1011,7 @@ Public Class Connect
                     errorNum = 93
                     userMessage = ""
                     errorSeverity = 1
-                    If searchTerm = "" Or searchTerm = " " Or searchTerm = Chr(13) Or searchTerm = Chr(13) & Chr(10) Or searchTerm = Chr(10) Then
+                    If searchTerm = "" Or searchTerm = " " Or searchTerm = vbCr Or searchTerm = vbCrLf Or searchTerm = vbLf Then
                         MessageBox.Show("Please select" + selectionType + "in the " + applicationSpecific, "Info", MessageBoxButtons.OK, MessageBoxIcon.Information)
                         searchTerm = "#123#"
                         Return searchTerm
@@ -1023,7 +1023,7 @@ Public Class Connect
                     Try
                         objOutlook = DirectCast(Marshal.GetActiveObject("Outlook.Application"), Outlook.Application)
                     Catch
-                        MessageBox.Show("torreVel can't detect open " + officeApplication + " " + applicationSpecific + Chr(13) + "If the " + applicationSpecific + " is open, please restart your PC.", appTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        MessageBox.Show("torreVel can't detect open " + officeApplication + " " + applicationSpecific + vbCr + "If the " + applicationSpecific + " is open, please restart your PC.", appTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
                         searchTerm = "#123#"
                         Return searchTerm
                     End Try
@@ -1148,7 +1148,7 @@ Public Class Connect
 
                     ' The empty checks here apply to the text from the HTML and Word editor
                     ' branches alike.
-                    If searchTerm = "" Or searchTerm = " " Or searchTerm = Chr(13) Or searchTerm = Chr(13) & Chr(10) Or searchTerm = Chr(10) Then
+                    If searchTerm = "" Or searchTerm = " " Or searchTerm = vbCr Or searchTerm = vbCrLf Or searchTerm = vbLf Then
                         errorNum = 111
                         userMessage = ""
                         MessageBox.Show("Please select" + selectionType + "in the " + applicationSpecific, "Info", MessageBoxButtons.OK, MessageBoxIcon.Information)

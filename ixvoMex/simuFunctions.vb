@@ -497,7 +497,7 @@ Module simuFunctions
         For i = 2 To microsoftLanguages.GetUpperBound(0)
           supportedLanguages += ", " & microsoftLanguages(i, 1)
         Next
-        MessageBox.Show(fromLang & " and " & toLang & " are not supported by Microsoft Translator." & Chr(13) & Chr(13) & "Microsoft Translator supports:" & Chr(13) & Chr(13) & supportedLanguages, "Info", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        MessageBox.Show(fromLang & " and " & toLang & " are not supported by Microsoft Translator." & vbCr & vbCr & "Microsoft Translator supports:" & vbCr & vbCr & supportedLanguages, "Info", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
         Exit Sub
       ElseIf Not fromLangSupported And toLangSupported Then
@@ -506,7 +506,7 @@ Module simuFunctions
         For i = 2 To microsoftLanguages.GetUpperBound(0)
           supportedLanguages += ", " & microsoftLanguages(i, 1)
         Next
-        MessageBox.Show(fromLang & " is not supported by Microsoft Translator." & Chr(13) & Chr(13) & "Microsoft Translator supports:" & Chr(13) & Chr(13) & supportedLanguages, "Info", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        MessageBox.Show(fromLang & " is not supported by Microsoft Translator." & vbCr & vbCr & "Microsoft Translator supports:" & vbCr & vbCr & supportedLanguages, "Info", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Exit Sub
       ElseIf fromLangSupported And Not toLangSupported Then
         errorNum = 256
@@ -514,7 +514,7 @@ Module simuFunctions
         For i = 2 To microsoftLanguages.GetUpperBound(0)
           supportedLanguages += ", " & microsoftLanguages(i, 1)
         Next
-        MessageBox.Show(toLang & " is not supported by Microsoft Translator." & Chr(13) & Chr(13) & "Microsoft Translator supports:" & Chr(13) & Chr(13) & supportedLanguages, "Info", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        MessageBox.Show(toLang & " is not supported by Microsoft Translator." & vbCr & vbCr & "Microsoft Translator supports:" & vbCr & vbCr & supportedLanguages, "Info", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Exit Sub
       End If
 
@@ -759,7 +759,7 @@ Module simuFunctions
     ' Every call opens the browser on the report page and also shows the message box.
     System.Diagnostics.Process.Start("http://www.addin-updates.example/errorReport.aspx?" & builtErrorMsg1 & usageStats)
 
-    MsgBox("Error " & errorNumConverted & Chr(13) & errorTitle & Chr(13) & userMessage & Chr(13) & "Severity: " & severityReport, MsgBoxStyle.Exclamation, appTitle)
+    MsgBox("Error " & errorNumConverted & vbCr & errorTitle & vbCr & userMessage & vbCr & "Severity: " & severityReport, MsgBoxStyle.Exclamation, appTitle)
   End Sub
 
   '
